@@ -29,6 +29,35 @@ Module modAutoUpdater
 #Region " Methods "
 
     ''' <summary>
+    ''' With no arguments open the window that writes update files, otherwise run the update given by
+    ''' the update file, product title, application folder, program data folder and optionally the
+    ''' application to restart
+    ''' </summary>
+    Friend Sub Main(ByVal args As String())
+        Application.EnableVisualStyles()
+        If args.Length = 0 Then
+            Application.Run(New frmCreateFile)
+            Exit Sub
+        End If
+        Try
+            Dim settings As New UpdateInfo
+            settings.Load(args(0))
+            settings.ProductTitle = args(1)
+            settings.ApplicationFolderPath = args(2)
+            settings.ProgramDataFolderPath = args(3)
+            If args.Length > 4 Then
+                settings.RestartApplicationPath = args(4)
+            End If
+            AutoUpdaterSettings = settings
+        Catch ex As Exception
+            LogException(ex, System.Reflection.MethodBase.GetCurrentMethod.Name.ToString)
+            Exit Sub
+        End Try
+        LogUpdateFileContents()
+        Application.Run(New frmMain)
+    End Sub
+
+    ''' <summary>
     ''' Log the current settings to get a snapshot of the configuration to download
     ''' </summary>
     Friend Sub LogUpdateFileContents()
