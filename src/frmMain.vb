@@ -237,6 +237,7 @@ Public Class frmMain
         Next
 
         If Not installerStarted Then
+            RemoveDownloadedFilesFolder()
             RestartApplication()
         End If
         ExitAutoUpdater()
