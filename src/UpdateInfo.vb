@@ -15,6 +15,7 @@ Public Class UpdateInfo
     Private m_ApplicationFolderPath As String = String.Empty
     Private m_ProgramDataFolderPath As String = String.Empty
     Private m_Files As New List(Of UpdateFileInfo)
+    Private Shared ReadOnly serializer As New XmlSerializer(GetType(UpdateInfo))
 
     <XmlElement("version")> _
     Public Property Version() As Integer
@@ -91,7 +92,6 @@ Public Class UpdateInfo
     ''' </summary>
     Public Sub Save(ByVal fileName As String)
         Using writer As New StreamWriter(fileName)
-            Dim serializer As New XmlSerializer(GetType(UpdateInfo))
             serializer.Serialize(writer, Me)
         End Using
     End Sub
@@ -101,7 +101,6 @@ Public Class UpdateInfo
     ''' </summary>
     Public Sub Load(ByVal fileName As String)
         Using reader As New StreamReader(fileName)
-            Dim serializer As New XmlSerializer(GetType(UpdateInfo))
             Dim loaded As UpdateInfo = CType(serializer.Deserialize(reader), UpdateInfo)
             m_Version = loaded.Version
             m_FilesSourceFolderPath = loaded.FilesSourceFolderPath
