@@ -44,7 +44,7 @@ Public Class frmMain
     Private WithEvents tmrDelayStart As Timer
 
     ''' <summary>
-    ''' Set when an installer file has been processed
+    ''' Set when an installer file has been started
     ''' </summary>
     Private installerStarted As Boolean
 
@@ -177,6 +177,8 @@ Public Class frmMain
             client.DownloadFileAsync(sourceFilePath, destFilePath)
         Catch ex As Exception
             LogException(ex, System.Reflection.MethodBase.GetCurrentMethod.Name.ToString)
+            RestartApplication()
+            ExitAutoUpdater()
         End Try
     End Sub
 
@@ -272,11 +274,11 @@ Public Class frmMain
             ' If the file exists, check the versions
             If dest.Exists AndAlso Not fi.ForceOverwrite Then
                 ' If both versions are > 0
-                Dim sourceVersion As String = FileVersionInfo.GetVersionInfo(source.FullName).FileVersion
-                Dim destVersion As String = FileVersionInfo.GetVersionInfo(dest.FullName).FileVersion
-                If Not String.IsNullOrEmpty(sourceVersion) AndAlso Not String.IsNullOrEmpty(destVersion) Then
-                    Dim sourceVersionNo As Version = New Version(sourceVersion)
-                    Dim destVersionNo As Version = New Version(destVersion)
+                Dim sourceVersion As FileVersionInfo = FileVersionInfo.GetVersionInfo(source.FullName)
+                Dim destVersion As FileVersionInfo = FileVersionInfo.GetVersionInfo(dest.FullName)
+                If Not String.IsNullOrEmpty(sourceVersion.FileVersion) AndAlso Not String.IsNullOrEmpty(destVersion.FileVersion) Then
+                    Dim sourceVersionNo As Version = New Version(sourceVersion.FileMajorPart, sourceVersion.FileMinorPart, sourceVersion.FileBuildPart, sourceVersion.FilePrivatePart)
+                    Dim destVersionNo As Version = New Version(destVersion.FileMajorPart, destVersion.FileMinorPart, destVersion.FileBuildPart, destVersion.FilePrivatePart)
                     If (Not sourceVersionNo Is Nothing AndAlso Not destVersionNo Is Nothing) AndAlso sourceVersionNo.CompareTo(destVersionNo) < 1 Then
                         LogMessage("File [{3}] not copied as source file version [{1}] is not higher than destination file version [{2}] ({0})", System.Reflection.MethodBase.GetCurrentMethod.Name.ToString, sourceVersionNo.ToString, destVersionNo.ToString, fi.FileName)
                         Exit Sub
@@ -377,10 +379,9 @@ Public Class frmMain
                 LogMessage("Installer may not have started ({0})", System.Reflection.MethodBase.GetCurrentMethod.Name.ToString)
                 MessageBox.Show("The installer may not have started correctly" & vbNewLine & "Please contact your system administrator for assistance.", Me.productTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
+            installerStarted = True
         Catch ex As Exception
             LogException(ex, System.Reflection.MethodBase.GetCurrentMethod.Name.ToString)
-        Finally
-            installerStarted = True
         End Try
     End Sub
 
@@ -398,6 +399,9 @@ Public Class frmMain
 
         If Not String.IsNullOrEmpty(Me.downloadsFolder) Then
             StartDownloads()
+        Else
+            RestartApplication()
+            ExitAutoUpdater()
         End If
 
         tmrDelayStart.Stop()

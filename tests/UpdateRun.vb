@@ -63,9 +63,9 @@ Friend Class UpdateRun
 
     ''' <summary>
     ''' Writes a managed program that creates the mark file when it runs, standing in for the
-    ''' application to restart and for an installer
+    ''' application to restart and for an installer, with the given file version if any
     ''' </summary>
-    Public Shared Sub WriteMarkProgram(exePath As String, markPath As String)
+    Public Shared Sub WriteMarkProgram(exePath As String, markPath As String, Optional fileVersion As String = Nothing)
         Dim name As New AssemblyName(Path.GetFileNameWithoutExtension(exePath))
         Dim assembly As AssemblyBuilder = AppDomain.CurrentDomain.DefineDynamicAssembly(name, AssemblyBuilderAccess.Save, Path.GetDirectoryName(exePath))
         Dim type As TypeBuilder = assembly.DefineDynamicModule(name.Name, Path.GetFileName(exePath)).DefineType("Mark")
@@ -76,6 +76,10 @@ Friend Class UpdateRun
         il.Emit(OpCodes.Call, GetType(File).GetMethod("WriteAllText", {GetType(String), GetType(String)}))
         il.Emit(OpCodes.Ret)
         type.CreateType()
+        If fileVersion IsNot Nothing Then
+            assembly.SetCustomAttribute(New CustomAttributeBuilder(GetType(AssemblyFileVersionAttribute).GetConstructor({GetType(String)}), {fileVersion}))
+            assembly.DefineVersionInfoResource()
+        End If
         assembly.SetEntryPoint(main, PEFileKinds.ConsoleApplication)
         assembly.Save(Path.GetFileName(exePath))
     End Sub

@@ -26,7 +26,11 @@ Public Class UpdateRunTests
         Dim run As New UpdateRun
         Dim older As String = UpdateRun.Program
         Dim newer As String = GetType(FactAttribute).Assembly.Location
-        For Each copy As String() In {({"upgraded.dll", newer, older}), ({"kept.dll", older, newer}), ({"forced.dll", older, newer})}
+        ' Version strings may carry text after the number, the numbers alone are compared
+        UpdateRun.WriteMarkProgram(run.PathOf("newer with text.dll"), "", "2.0.0.0 (release)")
+        UpdateRun.WriteMarkProgram(run.PathOf("older with text.dll"), "", "1.0.0.0 (release)")
+        For Each copy As String() In {({"upgraded.dll", newer, older}), ({"kept.dll", older, newer}), ({"forced.dll", older, newer}),
+                                      ({"text.dll", run.PathOf("newer with text.dll"), run.PathOf("older with text.dll")})}
             File.Copy(copy(1), run.PathOf("src", copy(0)))
             File.Copy(copy(2), run.PathOf("app", copy(0)))
             run.Manifest.Files.Add(New UpdateFileInfo With {.FileName = copy(0), .FileDestination = "{app}", .ForceOverwrite = copy(0) = "forced.dll"})
@@ -37,6 +41,7 @@ Public Class UpdateRunTests
         Assert.Equal(File.ReadAllBytes(newer), File.ReadAllBytes(run.PathOf("app", "upgraded.dll")))
         Assert.Equal(File.ReadAllBytes(newer), File.ReadAllBytes(run.PathOf("app", "kept.dll")))
         Assert.Equal(File.ReadAllBytes(older), File.ReadAllBytes(run.PathOf("app", "forced.dll")))
+        Assert.Equal(File.ReadAllBytes(run.PathOf("newer with text.dll")), File.ReadAllBytes(run.PathOf("app", "text.dll")))
     End Sub
 
     <Fact>
@@ -61,6 +66,18 @@ Public Class UpdateRunTests
 
         Assert.Contains("Critical No update completed due to exception", log)
         Assert.True(run.MarkWritten("restarted"))
+
+        ' Nor does an update whose downloads never start, for an empty file list or a program data
+        ' folder that can't be written, keep the window open
+        Dim empty As New UpdateRun
+        empty.Run()
+        Assert.True(empty.MarkWritten("restarted"))
+        Dim unwritable As New UpdateRun
+        Directory.Delete(unwritable.PathOf("pd"))
+        File.WriteAllText(unwritable.PathOf("pd"), "")
+        unwritable.Manifest.Files.Add(New UpdateFileInfo With {.FileName = "missing.dll", .FileDestination = "{app}"})
+        unwritable.Run()
+        Assert.True(unwritable.MarkWritten("restarted"))
     End Sub
 
     <Fact>
