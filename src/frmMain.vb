@@ -251,23 +251,23 @@ Public Class frmMain
     Private Sub CopyDownloadFileToDestination(ByVal fi As UpdateFileInfo)
         Try
             Dim source As FileInfo = New FileInfo(Path.Combine(downloadsFolder, fi.FileName))
-            Dim regPath As String = fi.FileDestination
+            Dim destFolderPath As String = fi.FileDestination
 
             ' This section is to replace known tokens, 
             ' expand as your utility requires and we can discuss valid name space
-            regPath = regPath.Replace("{app}", AutoUpdaterSettings.ApplicationFolderPath)
-            regPath = regPath.Replace("{pd}", AutoUpdaterSettings.ProgramDataFolderPath)
-            regPath = regPath.Replace("{pf}", Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles))
+            destFolderPath = destFolderPath.Replace("{app}", AutoUpdaterSettings.ApplicationFolderPath)
+            destFolderPath = destFolderPath.Replace("{pd}", AutoUpdaterSettings.ProgramDataFolderPath)
+            destFolderPath = destFolderPath.Replace("{pf}", Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles))
             ' Yay x64 developers!!!
             Dim sys64To32 As DirectoryInfo = New DirectoryInfo("C:\Windows\SysWOW64")
             If sys64To32.Exists Then
-                regPath = regPath.Replace("{sys}", "C:\Windows\SysWOW64")
+                destFolderPath = destFolderPath.Replace("{sys}", "C:\Windows\SysWOW64")
             Else
-                regPath = regPath.Replace("{sys}", Environment.GetFolderPath(Environment.SpecialFolder.System))
+                destFolderPath = destFolderPath.Replace("{sys}", Environment.GetFolderPath(Environment.SpecialFolder.System))
             End If
 
             ' Setup the actual destination file
-            Dim dest As FileInfo = New FileInfo(Path.Combine(regPath, fi.FileName))
+            Dim dest As FileInfo = New FileInfo(Path.Combine(destFolderPath, fi.FileName))
             SetStatusText(String.Format("Updating file [{0}]", dest.FullName))
             LogMessage("Updating file [{1}] ({0})", System.Reflection.MethodBase.GetCurrentMethod.Name.ToString, dest.FullName)
 
