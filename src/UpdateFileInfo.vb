@@ -58,7 +58,7 @@ Public Class UpdateFileInfo
         End Set
     End Property
 
-    Public Overrides Function toString() As String
+    Public Overrides Function ToString() As String
         Return String.Format("File [{0}] destination [{1}] action [{2}] force overwrite [{3}]", _
                              m_FileName, _
                              m_FileDestination, _
